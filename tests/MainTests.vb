@@ -89,6 +89,12 @@ Public Class MainTests
         Return form
     End Function
 
+    ' アドレスを入力して追加を押す
+    Private Function Add(ByVal address As String, ByVal ParamArray answers() As DialogResult) As List(Of String)
+        form.cboRssFeed.Text = address
+        Return Answer(AddressOf form.btnRssAdd.PerformClick, answers)
+    End Function
+
     Private Function Titles() As String()
         Return form.RssListBox.Items.Cast(Of String).ToArray()
     End Function
@@ -121,28 +127,34 @@ Public Class MainTests
     <Fact>
     Public Sub AddsFeedByItsAddress()
         Open("Zeta,http://127.0.0.1/z")
-        form.cboRssFeed.Text = Url("rss2.xml")
-        Assert.Equal({"確認:Two Feed"}, Answer(AddressOf form.btnRssAdd.PerformClick, DialogResult.No))
+        Assert.Equal({"確認:Two Feed"}, Add(Url("rss2.xml"), DialogResult.No))
         Assert.Equal({"Zeta,http://127.0.0.1/z"}, File.ReadAllLines(rssPath))
 
-        form.cboRssFeed.Text = Url("rss2.xml")
-        Answer(AddressOf form.btnRssAdd.PerformClick, DialogResult.Yes)
+        Add(Url("rss2.xml"), DialogResult.Yes)
         Assert.Equal({"Two Feed," & Url("rss2.xml"), "Zeta,http://127.0.0.1/z"}, File.ReadAllLines(rssPath))
         Assert.Equal({"Two Feed", "Zeta"}, Titles())
 
-        form.cboRssFeed.Text = ""
-        Assert.Empty(Answer(AddressOf form.btnRssAdd.PerformClick))
-        form.cboRssFeed.Text = Url("rss2.xml")
-        Assert.Equal({"確認:既に登録されています"}, Answer(AddressOf form.btnRssAdd.PerformClick, DialogResult.OK))
+        Assert.Empty(Add(""))
+        Assert.Equal({"確認:既に登録されています"}, Add(Url("rss2.xml"), DialogResult.OK))
         Assert.Equal(2, File.ReadAllLines(rssPath).Length)
     End Sub
 
     <Fact>
     Public Sub AddsFeedNamedByWebPage()
         Open()
-        form.cboRssFeed.Text = Url("page.html")
-        Assert.Equal({"確認:Atom Feed"}, Answer(AddressOf form.btnRssAdd.PerformClick, DialogResult.Yes))
+        Assert.Equal({"確認:Atom Feed"}, Add(Url("page.html"), DialogResult.Yes))
         Assert.Equal({"Atom Feed," & Url("atom.xml")}, File.ReadAllLines(rssPath))
+
+        Assert.Equal({"確認:既に登録されています"}, Add(Url("page.html"), DialogResult.OK))
+        Assert.Single(File.ReadAllLines(rssPath))
+    End Sub
+
+    <Fact>
+    Public Sub RefusesAddressesThatNameNoFeed()
+        Open()
+        Assert.Equal({":上の[URL(Rss,Atom)]に正しくアドレスを入力してください。"}, Add(Url("missing.xml"), DialogResult.OK))
+        Assert.Equal({":アドレスの取得に失敗しました"}, Add(Url("plain.html"), DialogResult.OK))
+        Assert.Empty(File.ReadAllLines(rssPath))
     End Sub
 
     <Fact>
@@ -195,6 +207,13 @@ Public Class MainTests
         File.WriteAllLines(backUpPath, {"B,http://127.0.0.1/b"})
         Answer(AddressOf form.btnRecovery.PerformClick, DialogResult.OK, DialogResult.OK)
         Assert.Equal({"B,http://127.0.0.1/b"}, File.ReadAllLines(rssPath))
+        Assert.Equal({"B"}, Titles())
+
+        ' 起動時に rss.txt が無ければ、Yes でバックアップから復旧する
+        form.Dispose()
+        File.Delete(rssPath)
+        form = New Main()
+        Answer(AddressOf form.Show, DialogResult.Yes, DialogResult.OK, DialogResult.OK)
         Assert.Equal({"B"}, Titles())
 
         File.Delete(backUpPath)
