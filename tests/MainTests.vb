@@ -82,12 +82,11 @@ Public Class MainTests
     End Function
 
     ' rss.txt を書いてフォームを開く
-    Private Function Open(ByVal ParamArray lines() As String) As Main
+    Private Sub Open(ByVal ParamArray lines() As String)
         File.WriteAllLines(rssPath, lines)
         form = New Main()
         form.Show()
-        Return form
-    End Function
+    End Sub
 
     ' アドレスを入力して追加を押す
     Private Function Add(ByVal address As String, ByVal ParamArray answers() As DialogResult) As List(Of String)
