@@ -207,6 +207,7 @@ Public Class Main
             If txt = vbNullString Then
                 Exit Sub
             End If
+            txt = New Ganss.Xss.HtmlSanitizer().Sanitize(txt)
             txt = txt.Replace(".html", ".html" & Chr(34) + "target=" + Chr(34) + "_blank")
             Dim str As String = "<html>" & txt & "</html>"
             wbrRssArticle.Document.Body.InnerHtml = str
