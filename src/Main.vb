@@ -57,6 +57,7 @@ Public Class Main
     End Sub
     Private Sub RsstxtFile_Read() 'txtファイルを読み込みリストボックスに追加・ソート
         aryRssSiteItem.Clear() 'RSSリストクリア
+        If Not System.IO.File.Exists(rssUrlListPath) Then Exit Sub 'ファイルが無ければ空のリスト
         Using reader As New System.IO.StreamReader(rssUrlListPath)
             Dim buff As String = ""
             Dim rssSiteItem As New rssSiteItem
@@ -65,12 +66,12 @@ Public Class Main
                 buff = reader.ReadLine
                 'Readline は、次の行のデータを読み込み 行の最後の文字列を除く一行の文字を返し
                 ' ストリームの終端に達している場合は Nothing を返す
-                If Not buff Is Nothing Then
+                If Not buff Is Nothing AndAlso buff.Contains(",") Then
                     Dim index_start As Integer
                     Dim index_end As Integer
-                    index_end = buff.IndexOf(",")
+                    index_end = buff.LastIndexOf(",")
                     rssSiteItem.SiteTitle = buff.Substring(0, index_end)
-                    index_start = buff.IndexOf(",") + 1
+                    index_start = buff.LastIndexOf(",") + 1
                     rssSiteItem.SiteLink = buff.Substring(index_start)
 
                     aryRssSiteItem.Add(rssSiteItem)
@@ -395,7 +396,6 @@ Public Class Main
                 Case DialogResult.Cancel
                     dspClear()
                     RssListBox.Items.Clear()
-                    Call Recovery()
             End Select
         End Try
     End Sub
@@ -425,6 +425,7 @@ Public Class Main
                 If Not System.IO.File.Exists(rssUrlListPath) Then
                     MessageBox.Show("RSS.txtが存在しません")
                     Recovery()
+                    If Not System.IO.File.Exists(rssUrlListPath) Then Exit Sub
                 End If
 
                 System.IO.File.Copy(rssUrlListPath, BackUpRssUrlListPath, True)

@@ -116,9 +116,18 @@ Public Class MainTests
         Assert.Empty(Titles())
         form.Dispose()
 
-        Open("Zeta,http://127.0.0.1/z", "Alpha,http://127.0.0.1/a")
-        Assert.Equal({"Alpha", "Zeta"}, Titles())
-        Assert.Equal({"Alpha,http://127.0.0.1/a", "Zeta,http://127.0.0.1/z"}, File.ReadAllLines(rssPath))
+        ' Cancel では復旧せず、空のリストで開く
+        File.Delete(rssPath)
+        form = New Main()
+        Assert.Single(Answer(AddressOf form.Show, DialogResult.Cancel))
+        Assert.False(File.Exists(rssPath))
+        Assert.True(form.Visible)
+        form.Dispose()
+
+        ' 空行は読み飛ばし、タイトルのカンマはタイトルに残す
+        Open("Zeta,http://127.0.0.1/z", "", "Alpha, Beta,http://127.0.0.1/a")
+        Assert.Equal({"Alpha, Beta", "Zeta"}, Titles())
+        Assert.Equal({"Alpha, Beta,http://127.0.0.1/a", "Zeta,http://127.0.0.1/z"}, File.ReadAllLines(rssPath))
         form.btnClose.PerformClick()
         Assert.True(form.IsDisposed)
     End Sub
@@ -199,6 +208,13 @@ Public Class MainTests
 
     <Fact>
     Public Sub BacksUpAndRecovers()
+        ' 起動時に Yes を選んでもバックアップが無ければ、空のリストで開く
+        File.Delete(rssPath)
+        form = New Main()
+        Answer(AddressOf form.Show, DialogResult.Yes, DialogResult.OK, DialogResult.OK)
+        Assert.True(form.Visible)
+        form.Dispose()
+
         Open("A,http://127.0.0.1/a")
         Answer(AddressOf form.btnBackUp.PerformClick, DialogResult.OK, DialogResult.OK)
         Assert.Equal({"A,http://127.0.0.1/a"}, File.ReadAllLines(backUpPath))
