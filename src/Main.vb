@@ -185,6 +185,7 @@ Public Class Main
             End If
             '// 選択項目番号を取得
             Dim slvItems = .SelectedItems
+            If slvItems.Count = 0 Then Exit Sub
             Dim i As Integer = 0
             If slvItems.Count <> 0 Then
                 For j As Integer = 0 To slvItems.Count - 1
@@ -199,7 +200,7 @@ Public Class Main
             Dim txt As String = ""
             ' //リンクを設定
             llbRss.Links(0).LinkData = buff
-            If buff.Length > 0 Then llbRss.Enabled = True Else llbRss.Enabled = False
+            If Len(buff) > 0 Then llbRss.Enabled = True Else llbRss.Enabled = False
 
             ' // Link部分表示
             lblRssLink.Text = buff

@@ -169,7 +169,7 @@ Public Class MainTests
     Public Sub ShowsArticlesOfEachKindOfFeed()
         Open("A," & Url("atom.xml"), "B," & Url("rss1.rdf"), "C," & Url("rss2.xml"), "D," & Url("missing.xml"))
         form.RssListBox.SelectedIndex = 0
-        Assert.Equal({Local("2010-09-06T00:01Z") & " Alpha", Local("2010-09-07T12:30Z") & " Beta"}, Articles())
+        Assert.Equal({Local("2010-09-06T00:01Z") & " Alpha", Local("2010-09-07T12:30Z") & " Beta", Local("2010-09-08T00:00Z") & " Gamma"}, Articles())
         Assert.Equal("Atom Feed", form.lblRssTitle.Text)
         form.RssListBox.SelectedIndex = 1
         Assert.Equal({Local("2010-09-06T00:01Z") & " Uno"}, Articles())
@@ -195,6 +195,12 @@ Public Class MainTests
         Assert.Equal("http://127.0.0.1/atom/b", form.lblRssLink.Text)
         Dim doubleClick = GetType(Control).GetMethod("OnMouseDoubleClick", BindingFlags.Instance Or BindingFlags.NonPublic)
         Assert.Single(Answer(Sub() doubleClick.Invoke(form.ItemListView, {New MouseEventArgs(MouseButtons.Left, 2, 5, 5, 0)}), DialogResult.OK))
+
+        ' リンクの無い記事を選び、選択を外しても表示は変わらない
+        form.ItemListView.Items(2).Selected = True
+        Assert.False(form.llbRss.Enabled)
+        form.ItemListView.Items(2).Selected = False
+        Assert.Equal("Gamma", form.llbRss.Text)
     End Sub
 
     <Fact>
