@@ -469,6 +469,7 @@ Public Class Main
             Do While True
                 line = reader.ReadLine()
                 If line Is Nothing OrElse line.Contains("</head>") Then
+                    reader.Close()
                     MessageBox.Show("アドレスの取得に失敗しました")
                     Exit Sub
                 End If
@@ -478,11 +479,11 @@ Public Class Main
             Loop
             reader.Close()
             stream.Close()
-            index = line.IndexOf("http://")
+            index = line.IndexOf("href=" & Chr(34)) + 6
             line = line.Substring(index)
             num = line.IndexOf(Chr(34))
             line = line.Substring(0, num)
-            cboRssFeed.Text = line.ToString
+            cboRssFeed.Text = New Uri(New Uri(cboRssFeed.Text), line).AbsoluteUri
 
             '追加されるRSSリストがファイルに存在するか
             '　ならば警告文リターン
