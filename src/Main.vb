@@ -49,7 +49,6 @@ Public Class Main
         'それをソートしリストを作り直す
         Call RsstxtFile_Read()
         For Each rssSiteItem As rssSiteItem In aryRssSiteItem
-            Dim ltvItem As New ListViewItem(rssSiteItem.SiteTitle)
             RssListBox.Items.Add(rssSiteItem.SiteTitle)
         Next
         dspClear()
@@ -71,7 +70,7 @@ Public Class Main
                     Dim index_end As Integer
                     index_end = buff.LastIndexOf(",")
                     rssSiteItem.SiteTitle = buff.Substring(0, index_end)
-                    index_start = buff.LastIndexOf(",") + 1
+                    index_start = index_end + 1
                     rssSiteItem.SiteLink = buff.Substring(index_start)
 
                     aryRssSiteItem.Add(rssSiteItem)
@@ -102,9 +101,7 @@ Public Class Main
         Call FileNotFound()
         RsstxtFile_Read()
         For Each rssSiteItem As rssSiteItem In aryRssSiteItem
-            Dim buff As String
-            buff = New String(CType(rssSiteItem.SiteLink, Char()))
-            If buff = cboRssFeed.Text Then
+            If rssSiteItem.SiteLink = cboRssFeed.Text Then
                 System.Windows.Forms.MessageBox.Show("既に登録されています", "確認", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 Exit Sub
             End If
@@ -186,13 +183,10 @@ Public Class Main
             '// 選択項目番号を取得
             Dim slvItems = .SelectedItems
             If slvItems.Count = 0 Then Exit Sub
-            Dim i As Integer = 0
-            If slvItems.Count <> 0 Then
-                For j As Integer = 0 To slvItems.Count - 1
-                    i = i + slvItems(j).Index
-                Next
-            End If
-            Dim k As Integer = i
+            Dim k As Integer = 0
+            For j As Integer = 0 To slvItems.Count - 1
+                k = k + slvItems(j).Index
+            Next
 
             ' //タイトルにリンクを貼る
             llbRss.Text = aryRssItem(k).title
@@ -211,8 +205,7 @@ Public Class Main
             End If
             txt = New Ganss.Xss.HtmlSanitizer().Sanitize(txt)
             txt = txt.Replace(".html", ".html" & Chr(34) + "target=" + Chr(34) + "_blank")
-            Dim str As String = "<html>" & txt & "</html>"
-            wbrRssArticle.Document.Body.InnerHtml = str
+            wbrRssArticle.Document.Body.InnerHtml = "<html>" & txt & "</html>"
         End With
     End Sub
     Private Sub llbRss_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles llbRss.LinkClicked
@@ -262,10 +255,9 @@ Public Class Main
             Dim xmlNodes = xmlDoc.GetElementsByTagName("item")
 
             For Each xmlNode As XmlNode In xmlNodes
-                Dim xmlNodex = xmlNode.ChildNodes()
                 Dim rssItem As New rssItem
 
-                For Each xmlChild As XmlNode In xmlNodex
+                For Each xmlChild As XmlNode In xmlNode.ChildNodes
                     If xmlChild.Name = "title" Then rssItem.title = xmlChild.InnerText
                     If xmlChild.Name = "link" Then rssItem.link = xmlChild.InnerText
                     If xmlChild.Name = "dc:date" Then rssItem.updated = convertDateTime(xmlChild.InnerText)
@@ -295,13 +287,11 @@ Public Class Main
             '// RSS
             Dim xmlNodes = xmlDoc.GetElementsByTagName("entry")
             For Each xmlNode As XmlNode In xmlNodes
-                Dim xmlNodex = xmlNode.ChildNodes()
                 Dim rssItem As New rssItem
-                For Each xmlChild As XmlNode In xmlNodex
+                For Each xmlChild As XmlNode In xmlNode.ChildNodes
                     If xmlChild.Name = "title" Then rssItem.title = xmlChild.InnerText
                     If xmlChild.Name = "link" Then
-                        Dim att = xmlChild.Attributes
-                        For Each xmlAttribute As XmlAttribute In att
+                        For Each xmlAttribute As XmlAttribute In xmlChild.Attributes
                             If xmlAttribute.Name = "href" Then rssItem.link = xmlAttribute.Value
                         Next
                     End If
@@ -360,7 +350,6 @@ Public Class Main
         Try
             '保存されているrssリスト名からURLを設定
             For Each rssSiteItem As rssSiteItem In aryRssSiteItem
-                Dim ltvItem As New ListViewItem(rssSiteItem.SiteTitle)
                 If Me.RssListBox.SelectedItem = rssSiteItem.SiteTitle Then
                     xmlDoc.Load(rssSiteItem.SiteLink)
                     Exit For
@@ -488,9 +477,7 @@ Public Class Main
             '追加されるRSSリストがファイルに存在するか
             '　ならば警告文リターン
             For Each rssSiteItem As rssSiteItem In aryRssSiteItem
-                Dim buff As String
-                buff = New String(CType(rssSiteItem.SiteLink, Char()))
-                If buff = cboRssFeed.Text Then
+                If rssSiteItem.SiteLink = cboRssFeed.Text Then
                     MessageBox.Show("既に登録されています", "確認", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                     Exit Sub
                 End If
