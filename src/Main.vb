@@ -204,7 +204,7 @@ Public Class Main
                 Exit Sub
             End If
             txt = New Ganss.Xss.HtmlSanitizer().Sanitize(txt)
-            txt = txt.Replace(".html", ".html" & Chr(34) + "target=" + Chr(34) + "_blank")
+            txt = txt.Replace(".html", ".html" & ControlChars.Quote + "target=" + ControlChars.Quote + "_blank")
             wbrRssArticle.Document.Body.InnerHtml = "<html>" & txt & "</html>"
         End With
     End Sub
@@ -462,15 +462,15 @@ Public Class Main
                     MessageBox.Show("アドレスの取得に失敗しました")
                     Exit Sub
                 End If
-                If line.Contains("<link rel=" & Chr(34) & "alternate" & Chr(34)) Then
+                If line.Contains("<link rel=" & ControlChars.Quote & "alternate" & ControlChars.Quote) Then
                     Exit Do
                 End If
             Loop
             reader.Close()
             stream.Close()
-            index = line.IndexOf("href=" & Chr(34)) + 6
+            index = line.IndexOf("href=" & ControlChars.Quote) + 6
             line = line.Substring(index)
-            num = line.IndexOf(Chr(34))
+            num = line.IndexOf(ControlChars.Quote)
             line = line.Substring(0, num)
             cboRssFeed.Text = New Uri(New Uri(cboRssFeed.Text), line).AbsoluteUri
 
