@@ -120,8 +120,8 @@ Public Class Main
             xmlDoc.Load(cboRssFeed.Text)
 
             'タイトル取得処理を追加（エラーはキャッチ）
-            Dim sxN As XmlNodeList = xmlDoc.GetElementsByTagName("title")
-            lblRssTitle.Text = sxN.Item(0).InnerText
+            Dim titleNodes As XmlNodeList = xmlDoc.GetElementsByTagName("title")
+            lblRssTitle.Text = titleNodes.Item(0).InnerText
 
             Select Case xmlDoc.DocumentElement.Name
                 Case "rss" : getRSS2(xmlDoc) '// RSS 2.0
@@ -356,8 +356,8 @@ Public Class Main
                 End If
             Next
             'タイトル取得処理を追加（エラーはキャッチ）
-            Dim sxN As XmlNodeList = xmlDoc.GetElementsByTagName("title")
-            lblRssTitle.Text = sxN.Item(0).InnerText
+            Dim titleNodes As XmlNodeList = xmlDoc.GetElementsByTagName("title")
+            lblRssTitle.Text = titleNodes.Item(0).InnerText
 
             Select Case xmlDoc.DocumentElement.Name
                 Case "rss" : getRSS2(xmlDoc) '// RSS 2.0
@@ -488,8 +488,8 @@ Public Class Main
             xmlDoc.XmlResolver = Nothing
             xmlDoc.Load(cboRssFeed.Text)
             'タイトル取得処理を追加（エラーはキャッチ）
-            Dim sxN As XmlNodeList = xmlDoc.GetElementsByTagName("title")
-            lblRssTitle.Text = sxN.Item(0).InnerText
+            Dim titleNodes As XmlNodeList = xmlDoc.GetElementsByTagName("title")
+            lblRssTitle.Text = titleNodes.Item(0).InnerText
 
             Select Case xmlDoc.DocumentElement.Name
                 Case "rss" : getRSS2(xmlDoc) '// RSS 2.0
